@@ -7,7 +7,7 @@ here="$(cd "$(dirname "$0")" && pwd)"
 certs="$here/certs"
 if [ ! -f "$certs/server.crt" ]; then
     mkdir -p "$certs" && cd "$certs" || exit 1
-    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Updater stand-in CA" \
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Updater stand-in CA $(date +%s)-$$" \
         -keyout ca.key -out ca.crt 2>/dev/null
     openssl req -newkey rsa:2048 -nodes -subj "/CN=updater.example" -keyout server.key -out server.csr 2>/dev/null
     printf 'subjectAltName=DNS:updater.example,DNS:files.updater.example,DNS:raw.githubusercontent.com,DNS:befonts.com\n' > san.ext
