@@ -68,9 +68,16 @@ Public Class Form1Tests
         Return Regex.Match(File.ReadAllText(Stub(VersionFile)), "AssemblyFileVersion\(""(.*)""\)").Groups(1).Value
     End Function
 
+    ' The name that Fontinstaller saves the font zip under, in the current folder.
+    Private Const FontZip As String = "Font (Looks like Google font).zip"
+
+    Private Shared Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+    End Function
+
     ' A launcher exe whose ProductVersion is the given one.
     Private Shared Function MakeLauncher(version As String) As String
-        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Dim folder = NewFolder()
         Dim builder = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("GameLauncher"), AssemblyBuilderAccess.Save, folder)
         builder.DefineDynamicModule("GameLauncher.exe", "GameLauncher.exe")
         builder.DefineVersionInfoResource("GameLauncher", version, "", "", "")
@@ -97,7 +104,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub StartShowsNewsImagesAndSavedLauncherAndCloseEndsIt()
         Dim saved = MakeLauncher("1.0.0.0")
-        File.Delete("Font (Looks like Google font).zip")
+        File.Delete(FontZip)
         App.MySettings.Default.LauncherPath = saved
         Dim form = App.MyProject.Forms.Form1
         Dim images = False, path = ""
@@ -114,7 +121,7 @@ Public Class Form1Tests
         Assert.True(form.IsDisposed)
         ' The news, and no font download: 'Product Sans' is there.
         Assert.Equal({File.ReadAllText(Stub("updater.example/test"))}, Boxes)
-        Assert.False(File.Exists("Font (Looks like Google font).zip"))
+        Assert.False(File.Exists(FontZip))
     End Sub
 
     <Fact>
@@ -166,11 +173,11 @@ Public Class Form1Tests
     Public Sub MissingFontIsDownloadedAtStart()
         ' On the built exe in a child process. Debian's Mono can't open the zip (README), so the child
         ' stops at Process.Start, where on Windows it opens the zip and restarts.
-        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Dim folder = NewFolder()
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SBRWUpdaterbyLanteTra.exe") & """") With {.WorkingDirectory = folder, .UseShellExecute = False}
         info.EnvironmentVariables("FONTCONFIG_FILE") = "/etc/fonts/fonts.conf"
         info.EnvironmentVariables("XDG_DATA_HOME") = folder
-        Dim zip = Path.Combine(folder, "Font (Looks like Google font).zip")
+        Dim zip = Path.Combine(folder, FontZip)
         Using child = Process.Start(info)
             For i = 1 To 60
                 If File.Exists(zip) AndAlso child.WaitForExit(2000) Then Exit For
