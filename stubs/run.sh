@@ -1,5 +1,5 @@
 #!/bin/bash
-# Stand-in wrapper: makes the stand-in certificates on first use, starts
+# Stand-in wrapper: makes the stand-in certificates on first use, has Mono trust them, starts
 # proxy.py in the background, points the program at it through http_proxy,
 # sets MONO_IOMAP and FONTCONFIG_FILE, runs the command it is given and stops
 # the stand-in again.  Usage: stubs/run.sh COMMAND [ARGS...]
@@ -13,9 +13,10 @@ if [ ! -f "$certs/server.crt" ]; then
     printf 'subjectAltName=DNS:updater.example,DNS:files.updater.example,DNS:raw.githubusercontent.com,DNS:befonts.com\n' > san.ext
     openssl x509 -req -in server.csr -CA ca.crt -CAkey ca.key -CAcreateserial -days 3650 \
         -extfile san.ext -out server.crt 2>/dev/null
-    cert-sync --user ca.crt >/dev/null
     cd - >/dev/null
 fi
+# cert-sync makes the user's store hold this CA alone, so another checkout's run can't leave it untrusted.
+cert-sync --user "$certs/ca.crt" >/dev/null
 mkdir -p "$here/font"
 cp -u /usr/share/fonts/truetype/dejavu/DejaVuSans.ttf "$here/font/"
 
