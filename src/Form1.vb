@@ -101,11 +101,6 @@ Public Class Form1
             Dim pageSource As String = Client.DownloadString("https://updater.example/links")
             Client = New WebClient()
             Client.DownloadFileAsync(New Uri(pageSource), My.Computer.FileSystem.CurrentDirectory + "\Realease-" + Vo + ".zip")
-            MsgBox("Download complete!", MsgBoxStyle.Information, "Success!")
-            Button2.Visible = False
-            ProgressBar1.Visible = False
-            ProgressBar1.Value = 0
-            Button2.Text = "Download"
         Catch ex As Exception
             MsgBox("Server is not aviable - Try again later!")
             Dim Vo As String = lblversion2.Text
@@ -115,6 +110,18 @@ Public Class Form1
             Else
             End If
         End Try
+    End Sub
+
+    Private Sub Client_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles Client.DownloadFileCompleted
+        If e.Error Is Nothing Then
+            MsgBox("Download complete!", MsgBoxStyle.Information, "Success!")
+        Else
+            MsgBox(e.Error.Message)
+        End If
+        Button2.Visible = False
+        ProgressBar1.Visible = False
+        ProgressBar1.Value = 0
+        Button2.Text = "Download"
     End Sub
 
     Private Sub Client_DownloadProgressChanged(sender As Object, e As DownloadProgressChangedEventArgs) Handles Client.DownloadProgressChanged

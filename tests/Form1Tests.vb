@@ -161,7 +161,7 @@ Public Class Form1Tests
         OnBox = Sub(text) progress = form.ProgressBar1.Value
 
         form.Button2.PerformClick()
-        Pump(5, Function() File.Exists(target) AndAlso New FileInfo(target).Length = archive.Length)
+        Pump(5, Function() Boxes.Count > 1)
 
         Assert.Equal("Download complete!", Boxes.Last())
         Assert.Equal(100, progress)
@@ -217,12 +217,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub FailingServerOffersManualDownload()
+    Public Sub FailingServerOffersManualDownloadAndFailingArchiveIsReported()
         Dim form = Open(MakeLauncher("1.0.0.0"))
         Swap.Files("https://updater.example/links") = "/nonexistent"
         form.Button2.PerformClick()
         Assert.Equal("Server is not aviable - Try again later!", Boxes(1))
         Assert.EndsWith(" - Do you like to download manual?", Boxes(2))
+
+        Dim links = Path.GetTempFileName()
+        File.WriteAllText(links, "https://files.updater.example/missing.zip")
+        Swap.Files("https://updater.example/links") = links
+        form.Button2.PerformClick()
+        Pump(5, Function() Boxes.Count > 3)
+        Assert.Contains("404", Boxes(3))
     End Sub
 
     <Fact>
