@@ -17,7 +17,7 @@ Public Class Form1
                 Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
                 Dim ende As String = pageSource.IndexOf(")]")
                 If start > 0 And ende > 0 Then
-                    Dim RichWersionMap As String = pageSource.Substring(start + 20, 9)
+                    Dim RichWersionMap As String = pageSource.Substring(start + 20).Split(")"c)(0)
                     lblversion2.Text = RichWersionMap.Replace(My.Settings.symbol, "")
                 End If
             Catch ex As Exception
@@ -28,9 +28,9 @@ Public Class Form1
 
         My.Settings.LauncherPath = TextBox1.Text
         My.Settings.Save()
-        Dim V = lblversion2.Text
-        Select Case V
-            Case Is > lblversion.Text
+        Dim V As Version = Nothing, L As Version = Nothing
+        Select Case Version.TryParse(lblversion2.Text, V) AndAlso (Not Version.TryParse(lblversion.Text, L) OrElse V > L)
+            Case True
                 Button2.Visible = True
                 ProgressBar1.Visible = True
             Case Else
@@ -75,7 +75,7 @@ Public Class Form1
             Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
             Dim ende As String = pageSource.IndexOf(")]")
             If start > 0 And ende > 0 Then
-                Dim RichWersionMap As String = pageSource.Substring(start + 20, 9)
+                Dim RichWersionMap As String = pageSource.Substring(start + 20).Split(")"c)(0)
                 lblversion2.Text = RichWersionMap.Replace(My.Settings.symbol, "")
             End If
         Catch ex As Exception
@@ -83,9 +83,9 @@ Public Class Form1
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
 
-        Dim V = lblversion2.Text
-        Select Case V
-            Case Is > lblversion.Text
+        Dim V As Version = Nothing, L As Version = Nothing
+        Select Case Version.TryParse(lblversion2.Text, V) AndAlso (Not Version.TryParse(lblversion.Text, L) OrElse V > L)
+            Case True
                 Button2.Visible = True
                 ProgressBar1.Visible = True
             Case Else

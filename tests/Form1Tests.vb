@@ -207,13 +207,30 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub MissingVersionFileSaysNoUpdate()
-        Dim form = Open("")
+    Public Sub MissingVersionFileSaysNoUpdateAndOffersNoDownload()
         Swap.Files("https://" & VersionFile) = "/nonexistent"
         Launcher = MakeLauncher("1.0.0.0")
+        Dim form = Open(Launcher)
+        Assert.False(form.Button2.Visible)
         form.Button1.PerformClick()
         Assert.Equal("No update aviable!", form.lblversion2.Text)
-        Assert.Equal(2, Boxes.Count)
+        Assert.False(form.Button2.Visible)
+        Assert.Equal(3, Boxes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub VersionsOfAnyLengthAreReadWholeAndComparedByParts()
+        Dim versions = Path.GetTempFileName()
+        File.WriteAllText(versions, "[assembly: AssemblyFileVersion(""2.1.10.11"")]")
+        Swap.Files("https://" & VersionFile) = versions
+        Dim form = Open(MakeLauncher("2.1.9.0"))
+        Assert.Equal("2.1.10.11", form.lblversion2.Text)
+        Assert.True(form.Button2.Visible)
+
+        Launcher = MakeLauncher("2.1.10.100")
+        form.Button1.PerformClick()
+        Assert.Equal("2.1.10.11", form.lblversion2.Text)
+        Assert.False(form.Button2.Visible)
     End Sub
 
     <Fact>
