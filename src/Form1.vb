@@ -52,20 +52,24 @@ Public Class Form1
         Dim FontName As String = "Product Sans"
         Dim FontSize As Single = 12.0F
         Dim PSANS As Font = New Font(FontName, FontSize, FontStyle.Regular, GraphicsUnit.Pixel)
-        If PSANS.Name = FontName Then
+        If PSANS.Name = FontName Or IO.File.Exists(My.Computer.FileSystem.CurrentDirectory + "\Font (Looks like Google font).zip") Then
         Else
             MsgBox("You need a Font! Downloading now!")
-            Dim MyWebClient As New WebClient()
-            MyWebClient.DownloadFile("https://befonts.com/wp-content/uploads/2018/08/product-sans.zip", My.Computer.FileSystem.CurrentDirectory + "\Font (Looks like Google font).zip")
-            System.Diagnostics.Process.Start(My.Computer.FileSystem.CurrentDirectory + "\Font (Looks like Google font).zip")
-            Application.Restart()
+            Try
+                Dim MyWebClient As New WebClient()
+                MyWebClient.DownloadFile("https://befonts.com/wp-content/uploads/2018/08/product-sans.zip", My.Computer.FileSystem.CurrentDirectory + "\Font (Looks like Google font).zip")
+                System.Diagnostics.Process.Start(My.Computer.FileSystem.CurrentDirectory + "\Font (Looks like Google font).zip")
+                Application.Restart()
+            Catch ex As WebException
+                MsgBox(ex.Message, MsgBoxStyle.Information)
+            End Try
         End If
 
     End Sub
     Private Function Autostart()
 
         Dim myFile As String = TextBox1.Text
-
+        If Not IO.File.Exists(myFile) Then Return Nothing
         Dim myFileVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(myFile)
 
         lblversion.Text = myFileVersion.ProductVersion
@@ -129,12 +133,15 @@ Public Class Form1
         Button2.Text = Math.Round(e.BytesReceived / 1024 / 1024) & " MB"
     End Sub
     Private Function NewsCheck()
-        Dim MyWebClient As New WebClient()
-        Dim pageSource As String = MyWebClient.DownloadString("https://updater.example/test")
-        If pageSource.Length < 5 Then
-        Else
-            MsgBox(pageSource, MsgBoxStyle.Information, "Newsbox for SBRW Updater")
-        End If
+        Try
+            Dim MyWebClient As New WebClient()
+            Dim pageSource As String = MyWebClient.DownloadString("https://updater.example/test")
+            If pageSource.Length < 5 Then
+            Else
+                MsgBox(pageSource, MsgBoxStyle.Information, "Newsbox for SBRW Updater")
+            End If
+        Catch ex As WebException
+        End Try
         Return Nothing
     End Function
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click

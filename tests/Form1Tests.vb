@@ -170,23 +170,38 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub MissingFontIsDownloadedAtStart()
-        ' On the built exe in a child process. Debian's Mono can't open the zip (README), so the child
+    Public Sub MissingFontIsDownloadedAtStartOnce()
+        ' On the built exe in child processes. Debian's Mono can't open the zip (README), so the child
         ' stops at Process.Start, where on Windows it opens the zip and restarts.
         Dim folder = NewFolder()
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SBRWUpdaterbyLanteTra.exe") & """") With {.WorkingDirectory = folder, .UseShellExecute = False}
-        info.EnvironmentVariables("FONTCONFIG_FILE") = "/etc/fonts/fonts.conf"
-        info.EnvironmentVariables("XDG_DATA_HOME") = folder
         Dim zip = Path.Combine(folder, FontZip)
-        Using child = Process.Start(info)
-            For i = 1 To 60
-                If File.Exists(zip) AndAlso child.WaitForExit(2000) Then Exit For
-                Process.Start("xdotool", "key Return").WaitForExit()
-                Threading.Thread.Sleep(500)
-            Next
-            If Not child.HasExited Then child.Kill()
-        End Using
+        ' Runs the exe, answering its boxes, until it exits or 20 s pass; True when it still runs.
+        Dim Run = Function(proxy As String)
+                      Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SBRWUpdaterbyLanteTra.exe") & """") With {.WorkingDirectory = folder, .UseShellExecute = False}
+                      info.EnvironmentVariables("FONTCONFIG_FILE") = "/etc/fonts/fonts.conf"
+                      info.EnvironmentVariables("XDG_DATA_HOME") = folder
+                      info.EnvironmentVariables("http_proxy") = proxy
+                      Using child = Process.Start(info)
+                          For i = 1 To 20
+                              If child.WaitForExit(500) Then Return False
+                              Process.Start("xdotool", "key Return").WaitForExit()
+                              Threading.Thread.Sleep(500)
+                          Next
+                          child.Kill()
+                          Return True
+                      End Using
+                  End Function
+        ' Without a network the font can't be had, and the program goes on.
+        Assert.True(Run("http://127.0.0.1:9"))
+        Assert.False(File.Exists(zip))
+
+        Run(Environment.GetEnvironmentVariable("http_proxy"))
         Assert.Equal(File.ReadAllBytes(Stub("befonts.com/wp-content/uploads/2018/08/product-sans.zip")), File.ReadAllBytes(zip))
+
+        ' The zip that was opened once isn't fetched again at the restart.
+        File.WriteAllText(zip, "kept")
+        Assert.True(Run(Environment.GetEnvironmentVariable("http_proxy")))
+        Assert.Equal("kept", File.ReadAllText(zip))
     End Sub
 
     <Fact>
@@ -198,11 +213,13 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ShortNewsShowsNothing()
+    Public Sub ShortOrMissingNewsShowsNothing()
         Dim news = Path.GetTempFileName()
         File.WriteAllText(news, "Hi")
         Swap.Files("https://updater.example/test") = news
         Open("")
+        Swap.Files("https://updater.example/test") = "https://updater.example/missing"
+        Assert.True(Open("").Visible)
         Assert.Empty(Boxes)
     End Sub
 
@@ -250,9 +267,12 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub NoCountdownWithoutLauncher()
+    Public Sub NoCountdownWithoutLauncherAndNoCheckOfAMissingOne()
         Dim form = Open("")
         Pump(1.5)
         Assert.Equal("30", form.countdownlbl.Text)
+
+        form = Open(Path.Combine(NewFolder(), "GameLauncher.exe"))
+        Assert.True(form.Visible)
     End Sub
 End Class
