@@ -17,8 +17,8 @@ Public Class Form1
                 Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
                 Dim ende As String = pageSource.IndexOf(")]")
                 If start > 0 And ende > 0 Then
-                    Dim RichWersionMap As String = pageSource.Substring(start + 20).Split(")"c)(0)
-                    lblversion2.Text = RichWersionMap.Replace(My.Settings.symbol, "")
+                    Dim newVersion As String = pageSource.Substring(start + 20).Split(")"c)(0)
+                    lblversion2.Text = newVersion.Replace(My.Settings.symbol, "")
                 End If
             Catch ex As Exception
                 lblversion2.Text = "No update aviable!"
@@ -79,8 +79,8 @@ Public Class Form1
             Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
             Dim ende As String = pageSource.IndexOf(")]")
             If start > 0 And ende > 0 Then
-                Dim RichWersionMap As String = pageSource.Substring(start + 20).Split(")"c)(0)
-                lblversion2.Text = RichWersionMap.Replace(My.Settings.symbol, "")
+                Dim newVersion As String = pageSource.Substring(start + 20).Split(")"c)(0)
+                lblversion2.Text = newVersion.Replace(My.Settings.symbol, "")
             End If
         Catch ex As Exception
             lblversion2.Text = "No update aviable!"
