@@ -14,8 +14,8 @@ Public Class Form1
             Try
                 Dim MyWebClient As New WebClient()
                 Dim pageSource As String = MyWebClient.DownloadString("https://raw.githubusercontent.com/SoapboxRaceWorld/GameLauncher_NFSW/interface_v3/GameLauncher/Properties/AssemblyInfo.cs")
-                Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
-                Dim ende As String = pageSource.IndexOf(")]")
+                Dim start As Integer = pageSource.IndexOf("AssemblyFileVersion(")
+                Dim ende As Integer = pageSource.IndexOf(")]")
                 If start > 0 And ende > 0 Then
                     Dim newVersion As String = pageSource.Substring(start + 20).Split(")"c)(0)
                     lblversion2.Text = newVersion.Replace(My.Settings.symbol, "")
@@ -76,8 +76,8 @@ Public Class Form1
         Try
             Dim MyWebClient As New WebClient()
             Dim pageSource As String = MyWebClient.DownloadString("https://raw.githubusercontent.com/SoapboxRaceWorld/GameLauncher_NFSW/interface_v3/GameLauncher/Properties/AssemblyInfo.cs")
-            Dim start As String = pageSource.IndexOf("AssemblyFileVersion(")
-            Dim ende As String = pageSource.IndexOf(")]")
+            Dim start As Integer = pageSource.IndexOf("AssemblyFileVersion(")
+            Dim ende As Integer = pageSource.IndexOf(")]")
             If start > 0 And ende > 0 Then
                 Dim newVersion As String = pageSource.Substring(start + 20).Split(")"c)(0)
                 lblversion2.Text = newVersion.Replace(My.Settings.symbol, "")
